@@ -1,0 +1,51 @@
+Imports Microsoft.Win32
+
+Public Class yzrRegistryCls
+   Private pVal As String
+   Private KeyName As String
+   Private SubKeyName As String
+
+   Public Sub New(ByVal RegistryKeyName As String, ByVal RegistrySubKeyName As String)
+      MyBase.New()
+
+      KeyName = RegistryKeyName
+      SubKeyName = RegistrySubKeyName
+
+      ' Reads the stored value at construction, so LastFile holds it right after New.
+      GetStateInfo()
+
+   End Sub
+
+   Public Property LastFile() As String
+      Get
+         Return pVal
+      End Get
+      Set(ByVal Value As String)
+         pVal = Value
+      End Set
+   End Property
+
+   Public Sub SaveStateInfo(ByVal Val2 As String)
+      Dim rgKey As RegistryKey
+
+      ' CreateSubKey opens the key under HKEY_CURRENT_USER, or creates it if it is missing.
+      rgKey = Registry.CurrentUser.CreateSubKey(KeyName)
+      rgKey.SetValue(SubKeyName, Val2)
+
+   End Sub
+
+   Public Sub GetStateInfo()
+      Dim rgKey As RegistryKey = Registry.CurrentUser
+      Dim rgVal As Object
+
+      Try
+         ' A missing key makes OpenSubKey return Nothing, so GetValue throws and the Catch sets
+         ' "".
+         rgKey = rgKey.OpenSubKey(KeyName)
+         rgVal = rgKey.GetValue(SubKeyName)
+         pVal = CType(rgVal, String)
+      Catch
+         pVal = ""
+      End Try
+   End Sub
+End Class
