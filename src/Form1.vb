@@ -77,7 +77,6 @@ Friend Class Form1
     Dim t1, t2, t3 As Integer
     Dim ConnectFail As Boolean
     Dim objInetExp As Object
-    Private Declare Function GetTickCount Lib "kernel32" () As Integer
 
     ''' <summary>
     ''' Replaces the grid with one page of results. PosLabel must already hold the range text that
@@ -386,12 +385,20 @@ Friend Class Form1
         Button1.Enabled = False
         tmpHtmTxt = ""
         Winsock1.RemoteHost = "www.ncbi.nlm.nih.gov"
-        t1 = GetTickCount()
+        t1 = Environment.TickCount
         ' Timer1_Tick treats more than 3000 ms without ConnectEvent as a failed connection.
         Timer1.Enabled = True
         ConnectFail = False
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Winsock1.Connect()   '接続
+    End Sub
+    ''' <summary>
+    ''' Enter in the Query box searches, as the Search button does.
+    ''' </summary>
+    Private Sub Query_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+        If e.KeyCode = Keys.Enter Then
+            Command3.PerformClick()
+        End If
     End Sub
     Private Sub RoutParam()
         Dim SP As Short
@@ -841,7 +848,7 @@ Friend Class Form1
         strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: Keep-Alive" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
         tmpHtmTxt = ""
         Winsock1.RemoteHost = "www.ncbi.nlm.nih.gov"
-        t1 = GetTickCount()
+        t1 = Environment.TickCount
         Timer1.Enabled = True
         ConnectFail = False
         Winsock1.Connect()   '接続
@@ -954,8 +961,8 @@ Friend Class Form1
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        t2 = GetTickCount()
-        ' GetTickCount is in milliseconds, so this is a 3-second connect limit.
+        t2 = Environment.TickCount
+        ' TickCount is in milliseconds, so this is a 3-second connect limit.
         If t2 - t1 > 3000 Then
             ConnectFail = True
             Timer1.Enabled = False

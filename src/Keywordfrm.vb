@@ -198,20 +198,22 @@ Friend Class Keywordfrm
                 Case 4
                     TxAges = " AND ""newborn""[MeSH Terms]"
                 Case 5
-                    TxAges = " AND ""child, preschool""[MeSH Terms]"
-                Case 6
                     ' [MeSH Terms:noexp] matches only that heading, not its narrower ones. This is
-                    ' what separates this case from the broader "child" case.
-                    TxAges = " AND ""child""[MeSH Terms:noexp]"
+                    ' what separates this case and cases 7 and 9 from the broader cases 1 to 3.
+                    TxAges = " AND ""infant""[MeSH Terms:noexp]"
+                Case 6
+                    TxAges = " AND ""child, preschool""[MeSH Terms]"
                 Case 7
-                    TxAges = " AND ""adolescence""[MeSH Terms]"
+                    TxAges = " AND ""child""[MeSH Terms:noexp]"
                 Case 8
-                    TxAges = " AND ""adult""[MeSH Terms:noexp]"
+                    TxAges = " AND ""adolescence""[MeSH Terms]"
                 Case 9
-                    TxAges = " AND ""middle age""[MeSH Terms]"
+                    TxAges = " AND ""adult""[MeSH Terms:noexp]"
                 Case 10
-                    TxAges = " AND ""aged""[MeSH Terms]"
+                    TxAges = " AND ""middle age""[MeSH Terms]"
                 Case 11
+                    TxAges = " AND ""aged""[MeSH Terms]"
+                Case 12
                     TxAges = " AND ""aged, 80 and over""[MeSH Terms]"
             End Select
         End If

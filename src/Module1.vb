@@ -55,12 +55,12 @@ Module Module1
         dy = Mid(Txt, s1 + 12, s2 - s1 - 12) '日数
         Dim day As Date
         day = Today.AddDays(-dy)
-        ' A PDat term becomes an explicit EDat range and an EDat term becomes a PDat range. The
+        ' A PDat term becomes an explicit PDat range and an EDat term an EDat range. The
         ' closing ")" and everything after it are kept.
         If InStr(Txt, "[PDat]Recent", CompareMethod.Binary) <> 0 Then
-            RecentDate = Microsoft.VisualBasic.Left(Txt, s1 - 1) & """" & DayText(day) & """[EDat] : " & """" & DayText(Today) & """" & "[EDat]" & Microsoft.VisualBasic.Right(Txt, Len(Txt) - s2 + 1)
-        Else
             RecentDate = Microsoft.VisualBasic.Left(Txt, s1 - 1) & """" & DayText(day) & """[PDat] : " & """" & DayText(Today) & """" & "[PDat]" & Microsoft.VisualBasic.Right(Txt, Len(Txt) - s2 + 1)
+        Else
+            RecentDate = Microsoft.VisualBasic.Left(Txt, s1 - 1) & """" & DayText(day) & """[EDat] : " & """" & DayText(Today) & """" & "[EDat]" & Microsoft.VisualBasic.Right(Txt, Len(Txt) - s2 + 1)
 
         End If
 
