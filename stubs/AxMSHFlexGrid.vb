@@ -22,11 +22,14 @@ Namespace AxMSHierarchicalFlexGridLib
             ' A new MSHFlexGrid has two rows and two columns.
             Rows = 2
             EnsureCols(2)
-            AddHandler View.CellMouseDown, Sub(s, e)
-                                               RowValue = e.RowIndex + 1
-                                               ColValue = Math.Max(e.ColumnIndex, 0)
-                                           End Sub
-            AddHandler View.CellDoubleClick, Sub(s, e) RaiseEvent DblClick(Me, EventArgs.Empty)
+            ' A click on a cell or a header makes it the current cell.
+            AddHandler View.MouseDown, Sub(s, e)
+                                           Dim hit As DataGridView.HitTestInfo = View.HitTest(e.X, e.Y)
+                                           If hit.ColumnIndex < 0 Then Return
+                                           RowValue = hit.RowIndex + 1
+                                           ColValue = hit.ColumnIndex
+                                       End Sub
+            AddHandler View.DoubleClick, Sub(s, e) RaiseEvent DblClick(Me, EventArgs.Empty)
         End Sub
 
         Private Sub EnsureCols(ByVal count As Integer)
@@ -70,7 +73,7 @@ Namespace AxMSHierarchicalFlexGridLib
         Public Overrides Property Text As String
             Get
                 If RowValue = 0 Then Return View.Columns(ColValue).HeaderText
-                Return CStr(View.Rows(RowValue - 1).Cells(ColValue).Value)
+                Return Convert.ToString(View.Rows(RowValue - 1).Cells(ColValue).Value)
             End Get
             Set(ByVal value As String)
                 If RowValue = 0 Then
