@@ -24,7 +24,7 @@ Namespace ADODB
 
     Public Class Connection
         Public Property Provider As String
-        Private ReadOnly Props As New Collections.Generic.Dictionary(Of String, [Property])(StringComparer.OrdinalIgnoreCase)
+        Private ReadOnly Props As New Dictionary(Of String, [Property])(StringComparer.OrdinalIgnoreCase)
         Friend Book As HSSFWorkbook
 
         Public ReadOnly Property Properties(ByVal name As String) As [Property]
@@ -58,7 +58,7 @@ Namespace ADODB
         Public Property CursorType As CursorTypeEnum
         Public Property LockType As LockTypeEnum
         Private Sheet As ISheet
-        Private ReadOnly Names As New Collections.Generic.List(Of String)
+        Private ReadOnly Names As New List(Of String)
         Private Record As Field()
 
         ''' <summary>Opens the sheet named by Source ("Sheet1$"); its first row gives the field names.</summary>

@@ -8,6 +8,11 @@ Namespace AxMSComCtl2
         Public Property OcxState As AxHost.State
         Public Property ContainingControl As ContainerControl
 
+        ' The ActiveX picker shows the short date unless told otherwise.
+        Public Sub New()
+            Format = DateTimePickerFormat.Short
+        End Sub
+
         Public Shadows Property Value As Date
             Get
                 Return MyBase.Value.Date

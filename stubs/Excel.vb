@@ -32,7 +32,7 @@ Namespace Excel
 
     Public Class Workbook
         Private ReadOnly Book As New HSSFWorkbook()
-        Private ReadOnly Sheets As New Collections.Generic.List(Of Worksheet)
+        Private ReadOnly Sheets As New List(Of Worksheet)
 
         Public Sub New(ByVal owner As Application)
             Sheets.Add(New Worksheet(owner, Book, Book.CreateSheet("Sheet1")))

@@ -15,8 +15,8 @@ Namespace EasyPubMed
 
     Public Class WmiServices
         ''' <summary>Answers "select * from Win32_Process where Name='x'" with the running processes of that name.</summary>
-        Public Function ExecQuery(ByVal query As String) As Collections.Generic.List(Of WmiProcess)
-            Dim found As New Collections.Generic.List(Of WmiProcess)
+        Public Function ExecQuery(ByVal query As String) As List(Of WmiProcess)
+            Dim found As New List(Of WmiProcess)
             Dim m As Match = Regex.Match(query, "from\s+Win32_Process\s+where\s+Name\s*=\s*'([^']*)'", RegexOptions.IgnoreCase)
             If Not m.Success Then Throw New ArgumentException("Invalid query: " & query)
             Dim name As String = Regex.Replace(m.Groups(1).Value, "\.exe$", "", RegexOptions.IgnoreCase)

@@ -6,7 +6,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Inherits System.ComponentModel.Component
         Implements System.ComponentModel.ISupportInitialize
 
-        Private ReadOnly Buttons As New Collections.Generic.Dictionary(Of Short, RadioButton)
+        Private ReadOnly Buttons As New Dictionary(Of Short, RadioButton)
 
         Public Sub New(ByVal container As System.ComponentModel.IContainer)
             container.Add(Me)
