@@ -94,7 +94,7 @@ Namespace AxMSWinsockLib
         End Sub
 
         Public Sub SendData(ByVal data As Object)
-            Dim bytes As Byte() = If(TypeOf data Is Byte(), CType(data, Byte()), Encoding.Default.GetBytes(CStr(data)))
+            Dim bytes As Byte() = Encoding.Default.GetBytes(CStr(data))
             Client.GetStream().Write(bytes, 0, bytes.Length)
         End Sub
 

@@ -175,7 +175,7 @@ Public Class Jobs
                                b.Option1(1).Checked = True
                                b.Period3.Checked = True
                            End Sub))
-        Main.Invoke(Sub() Main.Close())
+        Run(Sub() Main.Close())
         Assert.Equal(" AND (""" & CStr(#1/2/2024#) & """[PDat] : """ & CStr(#3/4/2024#) & """[PDat])",
                      Build(Sub(b)
                                b.Option1(0).Checked = True
