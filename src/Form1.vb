@@ -336,8 +336,8 @@ Friend Class Form1
         RecntTx = True
         PosLabel.Text = ""
         Keywords = Query.Text
-        If InStr(Keywords, Chr(13) & Chr(10)) <> 0 Then
-            Keywords = Keywords.Replace(Chr(13) & Chr(10), "")
+        If InStr(Keywords, Environment.NewLine) <> 0 Then
+            Keywords = Keywords.Replace(Environment.NewLine, "")
         End If
 
         Keywords = RecentDate(Keywords)
@@ -789,8 +789,8 @@ Friend Class Form1
         End If
         ' The query box is multiline. Line breaks are removed so each saved query stays on one
         ' line.
-        If InStr(Keywords, Chr(13) & Chr(10)) <> 0 Then
-            Keywords = Keywords.Replace(Chr(13) & Chr(10), "")
+        If InStr(Keywords, Environment.NewLine) <> 0 Then
+            Keywords = Keywords.Replace(Environment.NewLine, "")
         End If
 
         ComboRoutine1.Items.Add(Keywords)

@@ -4,7 +4,7 @@ Imports NPOI.HSSF.UserModel
 
 ''' <summary>One test a job, through the main window as a user drives it.</summary>
 Public Class Jobs
-    Implements IDisposable
+    Implements IDisposable, IClassFixture(Of EntrezStandIn)
 
     Private Main As Form1
 
@@ -81,7 +81,11 @@ Public Class Jobs
     <Fact>
     Public Sub SearchingAgainJumpsToThePageClampedToTheLast()
         Search("heart")
-        Run(Sub() Main.PageTx.Text = "2")
+        ' After Enter the query box holds a line break, which must not make this a new search.
+        Run(Sub()
+                Main.Query.Text = "heart" & Environment.NewLine
+                Main.PageTx.Text = "2"
+            End Sub)
         Click(Main.Command3)
         Assert.Equal({"Items 6-10 of 18", "Page 2 of 4", "6:"}, {Run(Function() Main.PosLabel.Text), Run(Function() Main.PageLabel.Text), Cell(1, 0)})
         Run(Sub() Main.PageTx.Text = "9")
@@ -100,7 +104,7 @@ Public Class Jobs
     Public Sub RoutineListAddsLoadsAndDeletesQueries()
         Main = OpenMain()
         Run(Sub()
-                Main.Query.Text = "heart" & vbCrLf & "[Title]"
+                Main.Query.Text = "heart" & Environment.NewLine & "[Title]"
                 Main.AddTx.PerformClick()
                 Main.Query.Text = "asthma"
                 Main.AddTx.PerformClick()
@@ -244,7 +248,7 @@ Public Class Jobs
             Assert.Equal("connection failed.", TakeMessage())
             Assert.True(Run(Function() Main.Command3.Enabled AndAlso Main.Button1.Enabled))
         Finally
-            Environment.SetEnvironmentVariable("WINSOCK_REMOTE", ServerAddress)
+            Environment.SetEnvironmentVariable("WINSOCK_REMOTE", EntrezStandIn.Address)
         End Try
     End Sub
 End Class

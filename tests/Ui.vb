@@ -7,7 +7,6 @@ Imports System.Threading
 ''' </summary>
 Module Ui
     Private Invoker As Control
-    Public ReadOnly ServerAddress As String
 
     Sub New()
         ' The loop thread must not touch this module's fields while its constructor runs.
@@ -23,11 +22,6 @@ Module Ui
         loopThread.Start()
         ready.WaitOne()
         Invoker = made
-        ServerAddress = "127.0.0.1:" & FreePort()
-        Dim server As Process = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EntrezServer.exe") & " " & ServerAddress.Split(":"c)(1)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() server.Kill()
-        server.StandardOutput.ReadLine()
-        Environment.SetEnvironmentVariable("WINSOCK_REMOTE", ServerAddress)
     End Sub
 
     Public Function FreePort() As Integer
@@ -84,3 +78,25 @@ Module Ui
                    End Function)
     End Function
 End Module
+
+''' <summary>
+''' The Entrez stand-in on a free loopback port, with the Winsock setting pointing at it, for the
+''' tests of one class; it is stopped when they are done, as the test host runs no exit handler.
+''' </summary>
+Public Class EntrezStandIn
+    Implements IDisposable
+
+    Public Shared Address As String
+    Private ReadOnly Server As Process
+
+    Public Sub New()
+        Address = "127.0.0.1:" & FreePort()
+        Server = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EntrezServer.exe") & " " & Address.Split(":"c)(1)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Server.StandardOutput.ReadLine()
+        Environment.SetEnvironmentVariable("WINSOCK_REMOTE", Address)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Kill()
+    End Sub
+End Class

@@ -103,12 +103,13 @@ Module Program
     End Function
 
     ''' <summary>
-    ''' Runs a term: clauses joined by AND, OR and NOT, read left to right. Quoted text is kept
+    ''' Runs a term: clauses joined by AND, OR and NOT, read left to right; any white space parts
+    ''' words, as a line break or tab in the term does on the real page. Quoted text is kept
     ''' whole and parentheses are dropped.
     ''' </summary>
     Function Search(ByVal term As String) As List(Of Article)
         Dim words As New List(Of String), word As New StringBuilder(), quoted As Boolean
-        For Each c As Char In term & " "
+        For Each c As Char In Regex.Replace(term, "\s", " ") & " "
             If c = """"c Then quoted = Not quoted
             If quoted OrElse (c <> " "c AndAlso c <> "("c AndAlso c <> ")"c) Then
                 word.Append(c)
