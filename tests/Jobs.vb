@@ -240,6 +240,7 @@ Public Class Jobs
 
     <Fact>
     Public Sub NoConnectionWithinThreeSecondsSaysConnectionFailed()
+        Dim standIn As String = Environment.GetEnvironmentVariable("WINSOCK_REMOTE")
         Environment.SetEnvironmentVariable("WINSOCK_REMOTE", "127.0.0.1:" & FreePort())
         Try
             Main = OpenMain()
@@ -248,7 +249,7 @@ Public Class Jobs
             Assert.Equal("connection failed.", TakeMessage())
             Assert.True(Run(Function() Main.Command3.Enabled AndAlso Main.Button1.Enabled))
         Finally
-            Environment.SetEnvironmentVariable("WINSOCK_REMOTE", EntrezStandIn.Address)
+            Environment.SetEnvironmentVariable("WINSOCK_REMOTE", standIn)
         End Try
     End Sub
 End Class

@@ -86,14 +86,13 @@ End Module
 Public Class EntrezStandIn
     Implements IDisposable
 
-    Public Shared Address As String
     Private ReadOnly Server As Process
 
     Public Sub New()
-        Address = "127.0.0.1:" & FreePort()
-        Server = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EntrezServer.exe") & " " & Address.Split(":"c)(1)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim port As Integer = FreePort()
+        Server = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EntrezServer.exe") & " " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Server.StandardOutput.ReadLine()
-        Environment.SetEnvironmentVariable("WINSOCK_REMOTE", Address)
+        Environment.SetEnvironmentVariable("WINSOCK_REMOTE", "127.0.0.1:" & port)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
