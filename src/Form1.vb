@@ -363,7 +363,7 @@ Friend Class Form1
 
             FirstParam = "db=PubMed&orig_db=PubMed&term=" & Keywords & "&showndispmax=" & MaxNum.Text & "&sort=&cmd=Search" & "&WebEnv="
 
-            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: Keep-Alive" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
+            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: close" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
         Else
 
             FirstChk = False
@@ -378,7 +378,7 @@ Friend Class Form1
             "&showndispmax=" & MaxNum.Text & _
             "&page=1&qd_page_no=2&qd_page_no=2&query_key=1" & _
             "&WebEnv=" & WebEnv
-            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(SecondParam)) & Chr(13) & Chr(10) & "Connection: Keep-Alive" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & SecondParam
+            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(SecondParam)) & Chr(13) & Chr(10) & "Connection: close" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & SecondParam
         End If
         ' Both search buttons stay disabled until CloseEvent or the timeout re-enables them.
         Command3.Enabled = False
@@ -444,6 +444,8 @@ Friend Class Form1
         If InStr(tmpHtmTxt, "No items found.") <> 0 Then
             PageLabel.Text = "No items found."
             PosLabel.Text = "0 Page"
+            ' The session token of the last search belongs to another query; a page jump must not send it.
+            WebEnv = ""
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             Return
         End If
@@ -493,6 +495,12 @@ Friend Class Form1
         Dim EP As Short
         Dim Pos As Object
 
+        If InStr(tmpHtmTxt, "No items found.") <> 0 Then
+            PageLabel.Text = "No items found."
+            PosLabel.Text = "0 Page"
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            Return
+        End If
 
         SP = CShort(InStr(tmpHtmTxt, "Items"))
         EP = SP
@@ -702,12 +710,14 @@ Friend Class Form1
         objInetExp.MenuBar = True
         If Grid1.Col <> 1 Then
             If Url Is Nothing OrElse (Url(Grid1.Row) = "http:///" Or (Url(Grid1.Row) = "")) Then
+                objInetExp.Quit()
                 Exit Sub
             Else
                 objInetExp.Navigate(Url(Grid1.Row))
             End If
         Else
             If Related Is Nothing OrElse (Related(Grid1.Row) = "http:///" Or (Related(Grid1.Row) = "")) Then
+                objInetExp.Quit()
                 Exit Sub
             Else
                 objInetExp.Navigate(Related(Grid1.Row))
@@ -755,9 +765,9 @@ Friend Class Form1
                     PageLabel.Text = "Toral Items: " & CStr(Grid1.Rows - 1)
                     PosLabel.Text = ""
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                    Button1.Enabled = True
+                    Command3.Enabled = True
                 End If
-                Button1.Enabled = True
-                Command3.Enabled = True
             ElseIf FirstChk = blnFirst Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 FirstParam()
@@ -845,7 +855,7 @@ Friend Class Form1
         Keywords = RecentDate(CStr(ComboRoutine1.Items(j)))
         Keywords = ChgTxt(Keywords)
         FirstParam = "db=PubMed&orig_db=PubMed&term=" & Keywords & "&showndispmax=" & MaxNum.Text & "&sort=&cmd=Search" & "&WebEnv="
-        strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: Keep-Alive" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
+        strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: close" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
         tmpHtmTxt = ""
         Winsock1.RemoteHost = "www.ncbi.nlm.nih.gov"
         t1 = Environment.TickCount
@@ -880,6 +890,12 @@ Friend Class Form1
         Dim XL_App As Excel.Application
         Dim XL_Book As Excel.Workbook
         Dim XL_Sheet As Excel.Worksheet
+        ' Excel processes already running are the user's own, and are not terminated below.
+        Dim OpenExcel As New Collection
+        Dim q As Object
+        For Each q In GetObject("winmgmts:{impersonationLevel=impersonate}").ExecQuery("select * from Win32_Process where Name='excel.exe'")
+            OpenExcel.Add(q.ProcessId, CStr(q.ProcessId))
+        Next
 
         Try
             XL_App = CType(CreateObject("Excel.Application"), Excel.Application)
@@ -949,7 +965,7 @@ Friend Class Form1
         Dim objWMI As Object = GetObject("winmgmts:{impersonationLevel=impersonate}")
         Dim p As Object
         For Each p In objWMI.ExecQuery("select * from Win32_Process where Name='excel.exe'")
-            p.Terminate()
+            If Not OpenExcel.Contains(CStr(p.ProcessId)) Then p.Terminate()
         Next
 
         If LangMode = 1 Then

@@ -143,6 +143,7 @@ Friend Class Keywordfrm
         TxHuman = ""
         TxSubsets = ""
         TxGender = ""
+        TxType = ""
         MakeKeyword()
         ' Item 0 of each filter list is its caption, so only an index above 0 adds a clause. Here
         ' the item text itself becomes the search term, e.g. " AND Review[ptyp]".
@@ -222,9 +223,9 @@ Friend Class Keywordfrm
         ' is checked when the form opens, so no date clause is added until one is chosen.
         If Period0.Checked = True Then
             If Option1(0).Checked = True Then
-                TxDate = " AND (" & Chr(34) & FromDate.Value & Chr(34) & "[PDat] : " & Chr(34) & ToDate.Value & Chr(34) & "[PDat])"
+                TxDate = " AND (" & Chr(34) & DayText(FromDate.Value) & Chr(34) & "[PDat] : " & Chr(34) & DayText(ToDate.Value) & Chr(34) & "[PDat])"
             ElseIf Option1(1).Checked = True Then
-                TxDate = " AND (" & Chr(34) & FromDate.Value & Chr(34) & "[EDat] : " & Chr(34) & ToDate.Value & Chr(34) & "[EDat])"
+                TxDate = " AND (" & Chr(34) & DayText(FromDate.Value) & Chr(34) & "[EDat] : " & Chr(34) & DayText(ToDate.Value) & Chr(34) & "[EDat])"
             End If
         Else
             If Option1(0).Checked = True Then

@@ -44,11 +44,11 @@ Module Module1
         If InStr(Txt, "[EDat]Recent", CompareMethod.Binary) <> 0 Then s1 = InStr(Txt, "[EDat]Recent", CompareMethod.Binary) 'インデックスの位置
         Dim s2 As Integer = s1
         Dim s As String
-        ' Scans forward from the tag to the first ")". A ")" must follow the tag.
+        ' Scans forward from the tag to the first ")", or to the end of the text if none follows.
         Do
             s2 = s2 + 1
             s = Mid(Txt, s2, 1)
-        Loop While s <> ")"
+        Loop While s <> ")" And s <> ""
         Dim dy As Integer
         ' 12 is the length of "[PDat]Recent". For "[PDat]Recent30)", dy is 30. Text between
         ' "Recent" and ")" that is not a number throws.
@@ -57,7 +57,7 @@ Module Module1
         day = Today.AddDays(-dy)
         ' A PDat term becomes an explicit PDat range and an EDat term an EDat range. The
         ' closing ")" and everything after it are kept.
-        If InStr(Txt, "[PDat]Recent", CompareMethod.Binary) <> 0 Then
+        If Mid(Txt, s1, 12) = "[PDat]Recent" Then
             RecentDate = Microsoft.VisualBasic.Left(Txt, s1 - 1) & """" & DayText(day) & """[PDat] : " & """" & DayText(Today) & """" & "[PDat]" & Microsoft.VisualBasic.Right(Txt, Len(Txt) - s2 + 1)
         Else
             RecentDate = Microsoft.VisualBasic.Left(Txt, s1 - 1) & """" & DayText(day) & """[EDat] : " & """" & DayText(Today) & """" & "[EDat]" & Microsoft.VisualBasic.Right(Txt, Len(Txt) - s2 + 1)
@@ -65,7 +65,7 @@ Module Module1
         End If
 
     End Function
-    Private Function DayText(ByVal day As Date) As String
+    Function DayText(ByVal day As Date) As String
         DayText = day.Year & "/" & NumOdr(day.Month, 2) & "/" & NumOdr(day.Day, 2)
     End Function
     'URL文字変換

@@ -31,6 +31,7 @@ Public Class yzrRegistryCls
       ' CreateSubKey opens the key under HKEY_CURRENT_USER, or creates it if it is missing.
       rgKey = Registry.CurrentUser.CreateSubKey(KeyName)
       rgKey.SetValue(SubKeyName, Val2)
+      rgKey.Close()
 
    End Sub
 
@@ -44,6 +45,7 @@ Public Class yzrRegistryCls
          rgKey = rgKey.OpenSubKey(KeyName)
          rgVal = rgKey.GetValue(SubKeyName)
          pVal = CType(rgVal, String)
+         rgKey.Close()
       Catch
          pVal = ""
       End Try

@@ -34,6 +34,12 @@ Namespace EasyPubMed
             Me.Running = running
         End Sub
 
+        Public ReadOnly Property ProcessId As Integer
+            Get
+                Return Running.Id
+            End Get
+        End Property
+
         Public Sub Terminate()
             Running.Kill()
         End Sub

@@ -11,6 +11,10 @@ Namespace InternetExplorer
         Private LocationURL As String
         Private Shown As Boolean
 
+        ''' <summary>Nothing to close: the page reaches the desktop browser only when Visible is set.</summary>
+        Public Sub Quit()
+        End Sub
+
         Public Sub Navigate(ByVal URL As String)
             LocationURL = URL
         End Sub

@@ -96,7 +96,11 @@ Public Class Jobs
 
     <Fact>
     Public Sub ATermWithNoMatchSaysNoItemsFound()
+        Search("heart")
         Search("zzzz")
+        Assert.Equal({"No items found.", "0 Page"}, Run(Function() {Main.PageLabel.Text, Main.PosLabel.Text}))
+        ' The same query again is sent as a page jump, which must find no items and not the last search's.
+        Click(Main.Command3)
         Assert.Equal({"No items found.", "0 Page"}, Run(Function() {Main.PageLabel.Text, Main.PosLabel.Text}))
     End Sub
 
@@ -128,9 +132,15 @@ Public Class Jobs
         Main = OpenMain()
         Post(Sub() Main.Button1.PerformClick())
         Assert.Equal("You have no routine queries.", TakeMessage())
-        Run(Sub() Main.ComboRoutine1.Items.AddRange({"asthma", "diabetes[Title]"}))
+        Dim enabledAt As New List(Of String)
+        Run(Sub()
+                Main.ComboRoutine1.Items.AddRange({"asthma", "diabetes[Title]"})
+                AddHandler Main.Button1.EnabledChanged, Sub() If Main.Button1.Enabled Then enabledAt.Add(Main.PageLabel.Text)
+            End Sub)
         Click(Main.Button1)
         Assert.True(WaitFor(Function() Main.PageLabel.Text = "Toral Items: 4"))
+        ' The search buttons come back only when the last query of the batch is done.
+        Assert.Equal({"Toral Items: 4"}, enabledAt)
         Assert.Equal({"PMID: 30000015", "PMID: 30000016", "PMID: 30000017", "PMID: 30000018"}, Column(5))
     End Sub
 
@@ -180,7 +190,7 @@ Public Class Jobs
                                b.Period3.Checked = True
                            End Sub))
         Run(Sub() Main.Close())
-        Assert.Equal(" AND (""" & CStr(#1/2/2024#) & """[PDat] : """ & CStr(#3/4/2024#) & """[PDat])",
+        Assert.Equal(" AND (""2024/01/02""[PDat] : ""2024/03/04""[PDat])",
                      Build(Sub(b)
                                b.Option1(0).Checked = True
                                b.Period0.Checked = True
@@ -213,9 +223,15 @@ Public Class Jobs
     <Fact>
     Public Sub OutputExcelWritesEveryRowToAnXlsBesideTheProgram()
         Search("heart")
+        ' A spreadsheet program the user already has open.
+        Dim userExcel As String = IO.Path.Combine(IO.Path.GetTempPath(), "excel")
+        IO.File.Copy("/bin/sleep", userExcel, True)
+        Dim running As Process = Process.Start(userExcel, "60")
         Dim folder As New IO.DirectoryInfo(Run(Function() Application.StartupPath)), before As Date = Now.AddSeconds(-1)
         Post(Sub() Main.ExcelBut.PerformClick())
         Assert.Equal("excel file was created.", TakeMessage())
+        Assert.False(running.HasExited)
+        running.Kill()
         Dim written As IO.FileInfo = folder.GetFiles("*.xls").Single(Function(f) f.LastWriteTime >= before)
         Assert.Matches("^\d{4}_\d{4}_\d{6}\.xls$", written.Name)
         Dim sheet = New HSSFWorkbook(written.OpenRead()).GetSheet("Sheet1")
