@@ -891,9 +891,10 @@ Friend Class Form1
         Dim XL_Book As Excel.Workbook
         Dim XL_Sheet As Excel.Worksheet
         ' Excel processes already running are the user's own, and are not terminated below.
+        Dim objWMI As Object = GetObject("winmgmts:{impersonationLevel=impersonate}")
         Dim OpenExcel As New Collection
         Dim q As Object
-        For Each q In GetObject("winmgmts:{impersonationLevel=impersonate}").ExecQuery("select * from Win32_Process where Name='excel.exe'")
+        For Each q In objWMI.ExecQuery("select * from Win32_Process where Name='excel.exe'")
             OpenExcel.Add(q.ProcessId, CStr(q.ProcessId))
         Next
 
@@ -962,7 +963,6 @@ Friend Class Form1
         Next
         my_rs2.Close()
         ExcelConnect.Close()
-        Dim objWMI As Object = GetObject("winmgmts:{impersonationLevel=impersonate}")
         Dim p As Object
         For Each p In objWMI.ExecQuery("select * from Win32_Process where Name='excel.exe'")
             If Not OpenExcel.Contains(CStr(p.ProcessId)) Then p.Terminate()
