@@ -74,7 +74,7 @@ Friend Class Form1
     Dim tmpN1 As Integer = 0
     Dim Queries() As String
     Dim numR As Integer = 0
-    Dim t1, t2, t3 As Integer
+    Dim t1 As Integer
     Dim ConnectFail As Boolean
     Dim objInetExp As Object
 
@@ -331,9 +331,7 @@ Friend Class Form1
     ''' </summary>
     Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         Dim FirstParam As String
-        Dim RecntTx As Boolean
 
-        RecntTx = True
         PosLabel.Text = ""
         Keywords = Query.Text
         If InStr(Keywords, Environment.NewLine) <> 0 Then
@@ -358,8 +356,7 @@ Friend Class Form1
 
         End If
         StrKey = Keywords
-        ' RecntTx is always True, so this tests FirstChk alone.
-        If FirstChk = RecntTx Then
+        If FirstChk Then
 
             FirstParam = "db=PubMed&orig_db=PubMed&term=" & Keywords & "&showndispmax=" & MaxNum.Text & "&sort=&cmd=Search" & "&WebEnv="
 
@@ -745,13 +742,9 @@ Friend Class Form1
     ''' after a timeout, because ConnectFail is set.
     ''' </summary>
     Private Sub Winsock1_CloseEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Winsock1.CloseEvent
-        Dim blnFirst As Boolean
-        Dim RouterParam As Boolean
-        blnFirst = True
-        RouterParam = True
         Winsock1.Close()
         If ConnectFail = False Then
-            If RoutineChk = RouterParam Then
+            If RoutineChk Then
                 RoutParam()
                 ' Each close starts the next saved query, so the batch runs strictly one query at
                 ' a time.
@@ -768,7 +761,7 @@ Friend Class Form1
                     Button1.Enabled = True
                     Command3.Enabled = True
                 End If
-            ElseIf FirstChk = blnFirst Then
+            ElseIf FirstChk Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 FirstParam()
 
@@ -977,9 +970,8 @@ Friend Class Form1
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        t2 = Environment.TickCount
         ' TickCount is in milliseconds, so this is a 3-second connect limit.
-        If t2 - t1 > 3000 Then
+        If Environment.TickCount - t1 > 3000 Then
             ConnectFail = True
             Timer1.Enabled = False
             Winsock1.Close()
