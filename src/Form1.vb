@@ -70,11 +70,11 @@ Friend Class Form1
     Dim MaxPage As Integer
     Dim StrKey As String
     Dim SameKey As Boolean
-    Dim numR4 As Integer
-    Dim tmpN1 As Integer = 0
+    Dim BatchCount As Integer
+    Dim NextQuery As Integer = 0
     Dim Queries() As String
     Dim numR As Integer = 0
-    Dim t1 As Integer
+    Dim ConnectStart As Integer
     Dim ConnectFail As Boolean
     Dim objInetExp As Object
 
@@ -87,9 +87,9 @@ Friend Class Form1
         Dim EP As Short
         Dim Rcount As Short
         Dim CopyCount As Integer
-        Dim Tmp9, Del1 As String
+        Dim Tmp9, RestTxt As String
         Dim ItemTxt As String
-        Dim HRef As Short
+        Dim ItemNo As Short
 
         Dim PostTxt As String
 
@@ -111,24 +111,24 @@ Friend Class Form1
         ' CtlState 0 is the closed state. The reply is parsed only after the socket has closed, so
         ' the full page is in tmpHtmTxt.
         If Winsock1.CtlState = 0 Then
-            Del1 = tmpHtmTxt
-            For HRef = 1 To Rcount
-                If HRef <> Rcount Then
-                    CopyCount = InStr(Del1, Tmp9)
+            RestTxt = tmpHtmTxt
+            For ItemNo = 1 To Rcount
+                If ItemNo <> Rcount Then
+                    CopyCount = InStr(RestTxt, Tmp9)
                     ' Drops everything up to and including the item marker. For example, with the
                     ' marker at position 5, the text kept starts right after it.
-                    Del1 = VB.Right(Del1, Len(Del1) - CopyCount - Len(Tmp9) + 1)
-                    CopyCount = InStr(Del1, Tmp9)
-                    ItemTxt = Microsoft.VisualBasic.Left(Del1, CopyCount - 1)
+                    RestTxt = VB.Right(RestTxt, Len(RestTxt) - CopyCount - Len(Tmp9) + 1)
+                    CopyCount = InStr(RestTxt, Tmp9)
+                    ItemTxt = Microsoft.VisualBasic.Left(RestTxt, CopyCount - 1)
                 Else
-                    CopyCount = InStr(Del1, Tmp9)
-                    Del1 = VB.Right(Del1, Len(Del1) - CopyCount - Len(Tmp9) + 1)
+                    CopyCount = InStr(RestTxt, Tmp9)
+                    RestTxt = VB.Right(RestTxt, Len(RestTxt) - CopyCount - Len(Tmp9) + 1)
                     ' The last item has no following item marker, so it ends at the next table.
                     ' PostTxt is a prefix of the item marker, so either kind of table matches.
-                    CopyCount = InStr(Del1, PostTxt)
-                    ItemTxt = Microsoft.VisualBasic.Left(Del1, CopyCount - 1)
+                    CopyCount = InStr(RestTxt, PostTxt)
+                    ItemTxt = Microsoft.VisualBasic.Left(RestTxt, CopyCount - 1)
                 End If
-                SelectTxt(ItemTxt, HRef)
+                SelectTxt(ItemTxt, ItemNo)
             Next
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         End If
@@ -143,9 +143,9 @@ Friend Class Form1
         Dim EP As Short
         Dim Rcount As Short
         Dim CopyCount As Integer
-        Dim Tmp9, Del1 As String
+        Dim Tmp9, RestTxt As String
         Dim ItemTxt As String
-        Dim HRef As Short
+        Dim ItemNo As Short
         Dim PostTxt As String
 
         Tmp9 = PosLabel.Text
@@ -160,164 +160,164 @@ Friend Class Form1
 
 
         If Winsock1.CtlState = 0 Then
-            Del1 = tmpHtmTxt
-            For HRef = 1 To Rcount
-                If HRef <> Rcount Then
-                    CopyCount = InStr(Del1, Tmp9)
-                    Del1 = VB.Right(Del1, Len(Del1) - CopyCount - Len(Tmp9) + 1)
-                    CopyCount = InStr(Del1, Tmp9)
-                    ItemTxt = Microsoft.VisualBasic.Left(Del1, CopyCount - 1)
+            RestTxt = tmpHtmTxt
+            For ItemNo = 1 To Rcount
+                If ItemNo <> Rcount Then
+                    CopyCount = InStr(RestTxt, Tmp9)
+                    RestTxt = VB.Right(RestTxt, Len(RestTxt) - CopyCount - Len(Tmp9) + 1)
+                    CopyCount = InStr(RestTxt, Tmp9)
+                    ItemTxt = Microsoft.VisualBasic.Left(RestTxt, CopyCount - 1)
                 Else
-                    CopyCount = InStr(Del1, Tmp9)
-                    Del1 = VB.Right(Del1, Len(Del1) - CopyCount - Len(Tmp9) + 1)
-                    CopyCount = InStr(Del1, PostTxt)
-                    ItemTxt = Microsoft.VisualBasic.Left(Del1, CopyCount - 1)
+                    CopyCount = InStr(RestTxt, Tmp9)
+                    RestTxt = VB.Right(RestTxt, Len(RestTxt) - CopyCount - Len(Tmp9) + 1)
+                    CopyCount = InStr(RestTxt, PostTxt)
+                    ItemTxt = Microsoft.VisualBasic.Left(RestTxt, CopyCount - 1)
                 End If
-                SelectTxt2(ItemTxt, HRef)
+                SelectTxt2(ItemTxt, ItemNo)
             Next
         End If
     End Sub
 
     ''' <summary>
-    ''' Fills columns 0-5 of row Rw from one result item. Str_Renamed is ByRef and is cut down as
+    ''' Fills columns 0-5 of row Rw from one result item. ItemTxt is ByRef and is cut down as
     ''' the author and journal fields are consumed.
     ''' </summary>
-    Private Sub SelectTxt(ByRef Str_Renamed As String, ByRef Rw As Short)
+    Private Sub SelectTxt(ByRef ItemTxt As String, ByRef Rw As Short)
         ' Positions are Short, so CShort throws OverflowException for any position above 32767.
         Dim CopyCount1, CopyCount2 As Short
         Dim Tmp9 As String
-        Dim Del9 As String
-        CopyCount1 = CShort(InStr(Str_Renamed, ":"))
+        Dim CellTxt As String
+        CopyCount1 = CShort(InStr(ItemTxt, ":"))
         Grid1.Col = 0
         Grid1.Row = Rw
         ' Text from the fourth character through the first colon, colon included.
-        Grid1.Text = Mid(Str_Renamed, 4, CopyCount1 - 3)
-        CopyCount1 = CShort(InStr(Str_Renamed, "<a href=" & Chr(34)))
+        Grid1.Text = Mid(ItemTxt, 4, CopyCount1 - 3)
+        CopyCount1 = CShort(InStr(ItemTxt, "<a href=" & Chr(34)))
         CopyCount2 = CopyCount1
 
         Do
-            Tmp9 = Mid(Str_Renamed, CopyCount2, 2)
+            Tmp9 = Mid(ItemTxt, CopyCount2, 2)
             CopyCount2 = CopyCount2 + 1
         Loop Until Tmp9 = Chr(34) & ">"
         ' The "<a href=" prefix plus the quote is 9 characters. The loop leaves CopyCount2 one
         ' past the quote of the closing quote-and-bracket, so the length stops just before that
         ' quote.
-        Url(Rw) = Mid(Str_Renamed, CopyCount1 + 9, CopyCount2 - CopyCount1 - 10)
+        Url(Rw) = Mid(ItemTxt, CopyCount1 + 9, CopyCount2 - CopyCount1 - 10)
 
         Url(Rw) = Replace(Url(Rw), "&amp;", "&")
 
         Do
             CopyCount1 = CShort(CopyCount1 + 1)
-            Tmp9 = Mid(Str_Renamed, CopyCount1, 4)
+            Tmp9 = Mid(ItemTxt, CopyCount1, 4)
         Loop Until Tmp9 = "</a>"
         ' Title is the link text, from after the closing quote-and-bracket up to the first "</a>"
         ' after the href.
-        Del9 = Mid(Str_Renamed, CopyCount2 + 1, CopyCount1 - CopyCount2 - 1)
+        CellTxt = Mid(ItemTxt, CopyCount2 + 1, CopyCount1 - CopyCount2 - 1)
         Grid1.Col = 2
         Grid1.Row = Rw
-        Grid1.Text = Del9
-        If InStr(Str_Renamed, "<a CLASS=") <> 0 Then
-            CopyCount1 = CShort(InStr(Str_Renamed, "<a CLASS=" & Chr(34) & "dblinks" & Chr(34)))
+        Grid1.Text = CellTxt
+        If InStr(ItemTxt, "<a CLASS=") <> 0 Then
+            CopyCount1 = CShort(InStr(ItemTxt, "<a CLASS=" & Chr(34) & "dblinks" & Chr(34)))
             CopyCount2 = CopyCount1
 
             Do
-                Tmp9 = Mid(Str_Renamed, CopyCount2, 2)
+                Tmp9 = Mid(ItemTxt, CopyCount2, 2)
                 CopyCount2 = CopyCount2 + 1
             Loop Until Tmp9 = Chr(34) & ">"
             ' Skips 25 characters from the start of the dblinks anchor to reach its link value.
             ' The length ends before the closing quote-and-bracket, as above.
-            Related(Rw) = Mid(Str_Renamed, CopyCount1 + 25, CopyCount2 - CopyCount1 - 26)
+            Related(Rw) = Mid(ItemTxt, CopyCount1 + 25, CopyCount2 - CopyCount1 - 26)
             Related(Rw) = Replace(Related(Rw), "&amp;", "&")
             Grid1.Col = 1
             Grid1.Row = Rw
             Grid1.Text = "yes"
         End If
 
-        CopyCount1 = CShort(InStr(Str_Renamed, "<dd><font size=" & Chr(34) & "-1" & Chr(34) & ">"))
-        CopyCount2 = CShort(InStr(Str_Renamed, "<br>"))
+        CopyCount1 = CShort(InStr(ItemTxt, "<dd><font size=" & Chr(34) & "-1" & Chr(34) & ">"))
+        CopyCount2 = CShort(InStr(ItemTxt, "<br>"))
         ' The "<dd><font size="-1">" tag is 20 characters, so authors run from just after it up to
         ' the first "<br>".
-        Del9 = Mid(Str_Renamed, CopyCount1 + 20, CopyCount2 - CopyCount1 - 20)
+        CellTxt = Mid(ItemTxt, CopyCount1 + 20, CopyCount2 - CopyCount1 - 20)
         Grid1.Col = 3
         Grid1.Row = Rw
-        Grid1.Text = Del9
+        Grid1.Text = CellTxt
         ' Removing CopyCount2 + 3 characters drops the text through the 4-character "<br>".
-        Str_Renamed = VB.Right(Str_Renamed, Len(Str_Renamed) - CopyCount2 - 3)
-        CopyCount2 = CShort(InStr(Str_Renamed, "<br>"))
-        Del9 = Microsoft.VisualBasic.Left(Str_Renamed, CopyCount2 - 1)
+        ItemTxt = VB.Right(ItemTxt, Len(ItemTxt) - CopyCount2 - 3)
+        CopyCount2 = CShort(InStr(ItemTxt, "<br>"))
+        CellTxt = Microsoft.VisualBasic.Left(ItemTxt, CopyCount2 - 1)
         Grid1.Col = 4
         Grid1.Row = Rw
-        Grid1.Text = Del9
-        Str_Renamed = VB.Right(Str_Renamed, Len(Str_Renamed) - CopyCount2 - 3)
-        CopyCount2 = CShort(InStr(Str_Renamed, "<br>"))
-        Del9 = Microsoft.VisualBasic.Left(Str_Renamed, CopyCount2 - 1)
+        Grid1.Text = CellTxt
+        ItemTxt = VB.Right(ItemTxt, Len(ItemTxt) - CopyCount2 - 3)
+        CopyCount2 = CShort(InStr(ItemTxt, "<br>"))
+        CellTxt = Microsoft.VisualBasic.Left(ItemTxt, CopyCount2 - 1)
         Grid1.Col = 5
         Grid1.Row = Rw
-        Grid1.Text = Del9
+        Grid1.Text = CellTxt
     End Sub
 
-    Private Sub SelectTxt2(ByRef Str_Renamed As String, ByRef Rw As Short)
+    Private Sub SelectTxt2(ByRef ItemTxt As String, ByRef Rw As Short)
         Dim CopyCount1, CopyCount2 As Short
         Dim Tmp9 As String
-        Dim Del9 As String
-        CopyCount1 = CShort(InStr(Str_Renamed, ":"))
+        Dim CellTxt As String
+        CopyCount1 = CShort(InStr(ItemTxt, ":"))
         Grid1.Col = 0
         ' Rw + tmpRows - 2 puts the first item on the blank last row. Example: the batch starts
         ' with 2 rows, so a 20-item query fills rows 1-20 and leaves 22 rows. The next query
         ' (tmpRows 22) starts at row 21.
         Grid1.Row = Rw + tmpRows - 2
-        Grid1.Text = Mid(Str_Renamed, 4, CopyCount1 - 3)
-        CopyCount1 = CShort(InStr(Str_Renamed, "<a href=" & Chr(34)))
+        Grid1.Text = Mid(ItemTxt, 4, CopyCount1 - 3)
+        CopyCount1 = CShort(InStr(ItemTxt, "<a href=" & Chr(34)))
         CopyCount2 = CopyCount1
 
         Do
-            Tmp9 = Mid(Str_Renamed, CopyCount2, 2)
+            Tmp9 = Mid(ItemTxt, CopyCount2, 2)
             CopyCount2 = CopyCount2 + 1
         Loop Until Tmp9 = Chr(34) & ">"
-        Url(Rw + tmpRows - 2) = Mid(Str_Renamed, CopyCount1 + 9, CopyCount2 - CopyCount1 - 10)
+        Url(Rw + tmpRows - 2) = Mid(ItemTxt, CopyCount1 + 9, CopyCount2 - CopyCount1 - 10)
         Url(Rw + tmpRows - 2) = Replace(Url(Rw + tmpRows - 2), "&amp;", "&")
 
         Do
             CopyCount1 = CShort(CopyCount1 + 1)
-            Tmp9 = Mid(Str_Renamed, CopyCount1, 4)
+            Tmp9 = Mid(ItemTxt, CopyCount1, 4)
         Loop Until Tmp9 = "</a>"
-        Del9 = Mid(Str_Renamed, CopyCount2 + 1, CopyCount1 - CopyCount2 - 1)
+        CellTxt = Mid(ItemTxt, CopyCount2 + 1, CopyCount1 - CopyCount2 - 1)
         Grid1.Col = 2
         Grid1.Row = Rw + tmpRows - 2
-        Grid1.Text = Del9
-        If InStr(Str_Renamed, "<a CLASS=") <> 0 Then
-            CopyCount1 = CShort(InStr(Str_Renamed, "<a CLASS=" & Chr(34) & "dblinks" & Chr(34)))
+        Grid1.Text = CellTxt
+        If InStr(ItemTxt, "<a CLASS=") <> 0 Then
+            CopyCount1 = CShort(InStr(ItemTxt, "<a CLASS=" & Chr(34) & "dblinks" & Chr(34)))
             CopyCount2 = CopyCount1
 
             Do
-                Tmp9 = Mid(Str_Renamed, CopyCount2, 2)
+                Tmp9 = Mid(ItemTxt, CopyCount2, 2)
                 CopyCount2 = CopyCount2 + 1
             Loop Until Tmp9 = Chr(34) & ">"
-            Related(Rw + tmpRows - 2) = Mid(Str_Renamed, CopyCount1 + 25, CopyCount2 - CopyCount1 - 26)
+            Related(Rw + tmpRows - 2) = Mid(ItemTxt, CopyCount1 + 25, CopyCount2 - CopyCount1 - 26)
             Related(Rw + tmpRows - 2) = Replace(Related(Rw + tmpRows - 2), "&amp;", "&")
 
             Grid1.Col = 1
             Grid1.Row = Rw + tmpRows - 2
             Grid1.Text = "yes"
         End If
-        CopyCount1 = CShort(InStr(Str_Renamed, "<dd><font size=" & Chr(34) & "-1" & Chr(34) & ">"))
-        CopyCount2 = CShort(InStr(Str_Renamed, "<br>"))
-        Del9 = Mid(Str_Renamed, CopyCount1 + 20, CopyCount2 - CopyCount1 - 20)
+        CopyCount1 = CShort(InStr(ItemTxt, "<dd><font size=" & Chr(34) & "-1" & Chr(34) & ">"))
+        CopyCount2 = CShort(InStr(ItemTxt, "<br>"))
+        CellTxt = Mid(ItemTxt, CopyCount1 + 20, CopyCount2 - CopyCount1 - 20)
         Grid1.Col = 3
         Grid1.Row = Rw + tmpRows - 2
-        Grid1.Text = Del9
-        Str_Renamed = VB.Right(Str_Renamed, Len(Str_Renamed) - CopyCount2 - 3)
-        CopyCount2 = CShort(InStr(Str_Renamed, "<br>"))
-        Del9 = Microsoft.VisualBasic.Left(Str_Renamed, CopyCount2 - 1)
+        Grid1.Text = CellTxt
+        ItemTxt = VB.Right(ItemTxt, Len(ItemTxt) - CopyCount2 - 3)
+        CopyCount2 = CShort(InStr(ItemTxt, "<br>"))
+        CellTxt = Microsoft.VisualBasic.Left(ItemTxt, CopyCount2 - 1)
         Grid1.Col = 4
         Grid1.Row = Rw + tmpRows - 2
-        Grid1.Text = Del9
-        Str_Renamed = VB.Right(Str_Renamed, Len(Str_Renamed) - CopyCount2 - 3)
-        CopyCount2 = CShort(InStr(Str_Renamed, "<br>"))
-        Del9 = Microsoft.VisualBasic.Left(Str_Renamed, CopyCount2 - 1)
+        Grid1.Text = CellTxt
+        ItemTxt = VB.Right(ItemTxt, Len(ItemTxt) - CopyCount2 - 3)
+        CopyCount2 = CShort(InStr(ItemTxt, "<br>"))
+        CellTxt = Microsoft.VisualBasic.Left(ItemTxt, CopyCount2 - 1)
         Grid1.Col = 5
         Grid1.Row = Rw + tmpRows - 2
-        Grid1.Text = Del9
+        Grid1.Text = CellTxt
 
     End Sub
 
@@ -382,7 +382,7 @@ Friend Class Form1
         Button1.Enabled = False
         tmpHtmTxt = ""
         Winsock1.RemoteHost = "www.ncbi.nlm.nih.gov"
-        t1 = Environment.TickCount
+        ConnectStart = Environment.TickCount
         ' Timer1_Tick treats more than 3000 ms without ConnectEvent as a failed connection.
         Timer1.Enabled = True
         ConnectFail = False
@@ -748,9 +748,9 @@ Friend Class Form1
                 RoutParam()
                 ' Each close starts the next saved query, so the batch runs strictly one query at
                 ' a time.
-                If tmpN1 < numR4 Then
-                    Search1(tmpN1)
-                    tmpN1 = tmpN1 + 1
+                If NextQuery < BatchCount Then
+                    Search1(NextQuery)
+                    NextQuery = NextQuery + 1
                 Else
                     ' Removes the trailing blank row that Display2 always leaves. Every remaining
                     ' row except the header is then a result.
@@ -830,15 +830,15 @@ Friend Class Form1
         End With
 
         RoutineChk = True
-        tmpN1 = 0
-        numR4 = ComboRoutine1.Items.Count
+        NextQuery = 0
+        BatchCount = ComboRoutine1.Items.Count
         ' The arrays are large enough for every index SelectTxt2 uses, as long as no query returns
         ' more than MaxNum items.
-        ReDim Url(CInt(MaxNum.Text) * numR4)
-        ReDim Related(CInt(MaxNum.Text) * numR4)
+        ReDim Url(CInt(MaxNum.Text) * BatchCount)
+        ReDim Related(CInt(MaxNum.Text) * BatchCount)
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Search1(0)
-        tmpN1 = tmpN1 + 1
+        NextQuery = NextQuery + 1
     End Sub
     Private Sub Search1(ByVal j As Integer)
         Dim FirstParam As String
@@ -851,7 +851,7 @@ Friend Class Form1
         strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: close" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
         tmpHtmTxt = ""
         Winsock1.RemoteHost = "www.ncbi.nlm.nih.gov"
-        t1 = Environment.TickCount
+        ConnectStart = Environment.TickCount
         Timer1.Enabled = True
         ConnectFail = False
         Winsock1.Connect()   '接続
@@ -971,7 +971,7 @@ Friend Class Form1
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' TickCount is in milliseconds, so this is a 3-second connect limit.
-        If Environment.TickCount - t1 > 3000 Then
+        If Environment.TickCount - ConnectStart > 3000 Then
             ConnectFail = True
             Timer1.Enabled = False
             Winsock1.Close()
