@@ -360,7 +360,7 @@ Friend Class Form1
 
             FirstParam = "db=PubMed&orig_db=PubMed&term=" & Keywords & "&showndispmax=" & MaxNum.Text & "&sort=&cmd=Search" & "&WebEnv="
 
-            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: close" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
+            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & vbCrLf & "Content-Type: application/x-www-form-urlencoded" & vbCrLf & "Host: www.ncbi.nlm.nih.gov" & vbCrLf & "User-Agent: Bririno EasyPubMed" & vbCrLf & "Content-Length: " & CStr(Len(FirstParam)) & vbCrLf & "Connection: close" & vbCrLf & "Cache-Control: no-cache" & vbCrLf & vbCrLf & FirstParam
         Else
 
             FirstChk = False
@@ -375,7 +375,7 @@ Friend Class Form1
             "&showndispmax=" & MaxNum.Text & _
             "&page=1&qd_page_no=2&qd_page_no=2&query_key=1" & _
             "&WebEnv=" & WebEnv
-            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(SecondParam)) & Chr(13) & Chr(10) & "Connection: close" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & SecondParam
+            strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & vbCrLf & "Content-Type: application/x-www-form-urlencoded" & vbCrLf & "Host: www.ncbi.nlm.nih.gov" & vbCrLf & "User-Agent: Bririno EasyPubMed" & vbCrLf & "Content-Length: " & CStr(Len(SecondParam)) & vbCrLf & "Connection: close" & vbCrLf & "Cache-Control: no-cache" & vbCrLf & vbCrLf & SecondParam
         End If
         ' Both search buttons stay disabled until CloseEvent or the timeout re-enables them.
         Command3.Enabled = False
@@ -848,7 +848,7 @@ Friend Class Form1
         Keywords = RecentDate(CStr(ComboRoutine1.Items(j)))
         Keywords = ChgTxt(Keywords)
         FirstParam = "db=PubMed&orig_db=PubMed&term=" & Keywords & "&showndispmax=" & MaxNum.Text & "&sort=&cmd=Search" & "&WebEnv="
-        strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & Chr(13) & Chr(10) & "Content-Type: application/x-www-form-urlencoded" & Chr(13) & Chr(10) & "Host: www.ncbi.nlm.nih.gov" & Chr(13) & Chr(10) & "User-Agent: Bririno EasyPubMed" & Chr(13) & Chr(10) & "Content-Length: " & CStr(Len(FirstParam)) & Chr(13) & Chr(10) & "Connection: close" & Chr(13) & Chr(10) & "Cache-Control: no-cache" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & FirstParam
+        strParam = "POST /entrez/queryd.fcgi?SUBMIT=y HTTP/1.1" & vbCrLf & "Content-Type: application/x-www-form-urlencoded" & vbCrLf & "Host: www.ncbi.nlm.nih.gov" & vbCrLf & "User-Agent: Bririno EasyPubMed" & vbCrLf & "Content-Length: " & CStr(Len(FirstParam)) & vbCrLf & "Connection: close" & vbCrLf & "Cache-Control: no-cache" & vbCrLf & vbCrLf & FirstParam
         tmpHtmTxt = ""
         Winsock1.RemoteHost = "www.ncbi.nlm.nih.gov"
         ConnectStart = Environment.TickCount
