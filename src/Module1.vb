@@ -127,10 +127,10 @@ Module Module1
     Function RegRead(ByVal PropertyName As String) As String
         Dim rgs As yzrRegistryCls = New yzrRegistryCls("Software\Bririno\EasyPubMed", PropertyName)
         ' A missing or empty value reads as "0".
-        If rgs.LastFile = "" Then
-            rgs.LastFile = "0"
+        If rgs.Value = "" Then
+            rgs.Value = "0"
         End If
-        RegRead = rgs.LastFile
+        RegRead = rgs.Value
     End Function
     Sub RegWrite(ByVal PropertyName2 As String, ByVal Valuetxt As String)
         Dim rgs2 As yzrRegistryCls = New EasyPubMed.yzrRegistryCls("Software\Bririno\EasyPubMed", PropertyName2)

@@ -3,20 +3,20 @@ Imports Microsoft.Win32
 Public Class yzrRegistryCls
    Private pVal As String
    Private KeyName As String
-   Private SubKeyName As String
+   Private ValueName As String
 
-   Public Sub New(ByVal RegistryKeyName As String, ByVal RegistrySubKeyName As String)
+   Public Sub New(ByVal RegistryKeyName As String, ByVal RegistryValueName As String)
       MyBase.New()
 
       KeyName = RegistryKeyName
-      SubKeyName = RegistrySubKeyName
+      ValueName = RegistryValueName
 
-      ' Reads the stored value at construction, so LastFile holds it right after New.
+      ' Reads the stored value at construction, so Value holds it right after New.
       GetStateInfo()
 
    End Sub
 
-   Public Property LastFile() As String
+   Public Property Value() As String
       Get
          Return pVal
       End Get
@@ -25,12 +25,12 @@ Public Class yzrRegistryCls
       End Set
    End Property
 
-   Public Sub SaveStateInfo(ByVal Val2 As String)
+   Public Sub SaveStateInfo(ByVal NewValue As String)
       Dim rgKey As RegistryKey
 
       ' CreateSubKey opens the key under HKEY_CURRENT_USER, or creates it if it is missing.
       rgKey = Registry.CurrentUser.CreateSubKey(KeyName)
-      rgKey.SetValue(SubKeyName, Val2)
+      rgKey.SetValue(ValueName, NewValue)
       rgKey.Close()
 
    End Sub
@@ -43,7 +43,7 @@ Public Class yzrRegistryCls
          ' A missing key makes OpenSubKey return Nothing, so GetValue throws and the Catch sets
          ' "".
          rgKey = rgKey.OpenSubKey(KeyName)
-         rgVal = rgKey.GetValue(SubKeyName)
+         rgVal = rgKey.GetValue(ValueName)
          pVal = CType(rgVal, String)
          rgKey.Close()
       Catch
