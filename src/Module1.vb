@@ -3,22 +3,22 @@ Module Module1
     Public Routines As String 'ルーチンチェック用
     Public LangMode As Integer
     ''' <summary>
-    ''' Left-pads str1 with zeros to y digits, e.g. NumOdr(7, 2) gives "07". A number already y
+    ''' Left-pads num with zeros to y digits, e.g. NumOdr(7, 2) gives "07". A number already y
     ''' digits or longer is returned unchanged, because the loop runs zero times when a is negative.
     ''' </summary>
-    Function NumOdr(ByVal str1 As Integer, ByVal y As Integer) As String
+    Function NumOdr(ByVal num As Integer, ByVal y As Integer) As String
         Dim a As Int16
-        Dim str1b As String = ""
-        a = y - str1.ToString.Length
+        Dim zeros As String = ""
+        a = y - num.ToString.Length
         Dim c As Int16
 
         If a <> 0 Then
             For c = 1 To a
-                str1b = str1b & "0"
+                zeros = zeros & "0"
             Next
         End If
 
-        NumOdr = str1b & str1
+        NumOdr = zeros & num
     End Function
 
     Function Day_folder() As String
@@ -132,9 +132,9 @@ Module Module1
         End If
         RegRead = rgs.Value
     End Function
-    Sub RegWrite(ByVal PropertyName2 As String, ByVal Valuetxt As String)
-        Dim rgs2 As yzrRegistryCls = New EasyPubMed.yzrRegistryCls("Software\Bririno\EasyPubMed", PropertyName2)
-        rgs2.SaveStateInfo(Valuetxt)
+    Sub RegWrite(ByVal PropertyName As String, ByVal Valuetxt As String)
+        Dim rgs As yzrRegistryCls = New yzrRegistryCls("Software\Bririno\EasyPubMed", PropertyName)
+        rgs.SaveStateInfo(Valuetxt)
     End Sub
 
 
