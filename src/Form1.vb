@@ -69,7 +69,6 @@ Friend Class Form1
     Dim Related() As String
     Dim MaxPage As Integer
     Dim StrKey As String
-    Dim SameKey As Boolean
     Dim BatchCount As Integer
     Dim NextQuery As Integer = 0
     Dim Queries() As String
@@ -934,11 +933,11 @@ Friend Class Form1
         my_rs2.LockType = ADODB.LockTypeEnum.adLockOptimistic
         my_rs2.Open(Options:=ADODB.CommandTypeEnum.adCmdTableDirect)
 
-        Dim tmp5, EndRow As Integer
+        Dim GridRow, EndRow As Integer
         EndRow = Grid1.Rows
-        For tmp5 = 1 To EndRow - 1
+        For GridRow = 1 To EndRow - 1
 
-            Grid1.Row = tmp5
+            Grid1.Row = GridRow
             With my_rs2
                 .AddNew()
                 Grid1.Col = 2
